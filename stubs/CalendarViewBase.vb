@@ -149,7 +149,7 @@ Namespace Global.Infragistics.Win.UltraWinSchedule
             For Each owner As Owner In info.VisibleOwners()
                 For Each appointment As Appointment In info.AppointmentsOf(owner, day, day.AddDays(1))
                     If top + LineHeight > cell.Rect.Bottom Then Return
-                    cell.Add(New UIElement(New Rectangle(cell.Rect.X + 2, top, cell.Rect.Width - 4, LineHeight - 1), appointment, appointment.StartDateTime.ToString("t ") & appointment.Subject))
+                    cell.Add(New UIElement(New Rectangle(cell.Rect.X + 2, top, cell.Rect.Width - 4, LineHeight - 1), appointment, appointment.StartDateTime.ToString("t") & " " & appointment.Subject))
                     top += LineHeight
                 Next
             Next
