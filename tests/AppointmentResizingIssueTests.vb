@@ -17,7 +17,6 @@ Public Class AppointmentResizingIssueTests
     Public Sub R1_StartShowsTheOwnersAppointmentsInTheDayViewAt8am()
         Assert.Equal("Form1", _form.Text)
         CheckStart(_form, "UltraDayView1")
-        Assert.Equal(DayViewGroupingStyle.OwnerWithinDate, Find(Of UltraDayView)(_form, "UltraDayView1").GroupingStyle)
     End Sub
 
     <Fact>

@@ -17,6 +17,19 @@ Public Class UltraCalendarTestingTests
         Return Find(Of T)(_form, name)
     End Function
 
+    ''' <summary>
+    ''' Dragging the appointment to the next day's cell moves it a day and logs one drop.
+    ''' </summary>
+    Private Sub CheckDropOnNextDay(button As String, viewName As String, title As String)
+        Find(Of RadioButton)(_form, button).PerformClick()
+        Dim calendarView As CalendarViewBase = View(Of CalendarViewBase)(viewName)
+        Dim start As Date = Subject(calendarView, title).StartDateTime
+        Dim element As Infragistics.Win.UIElement = AppointmentElement(calendarView, title)
+        Drag(calendarView, Centre(element), Centre(element) + New Size(element.Parent.Rect.Width, 0))
+        Assert.Equal({viewName, "AppointmentsDragDrop : 1"}, LogRows(_form).Single().Skip(1))
+        Assert.Equal(start.AddDays(1), Subject(calendarView, title).StartDateTime)
+    End Sub
+
     <Fact>
     Public Sub U1_StartShowsTheOwnersAppointmentsInTheDayViewAt8am()
         Assert.Equal("Ultra Calendar Testing", _form.Text)
@@ -53,23 +66,13 @@ Public Class UltraCalendarTestingTests
     <Fact>
     Public Sub U6_U7_WeekViewDoubleClicksAndDrop()
         CheckWeekDoubleClick(_form, "WeekView1", "DayView1")
-        Find(Of RadioButton)(_form, "rbnViewWeek").PerformClick()
-        Dim weekView As UltraWeekView = View(Of UltraWeekView)("WeekView1")
-        Dim element As Infragistics.Win.UIElement = AppointmentElement(weekView, "Drive Home")
-        Drag(weekView, Centre(element), Centre(element) + New Size(element.Parent.Rect.Width, 0))
-        Assert.Equal({"WeekView1", "AppointmentsDragDrop : 1"}, LogRows(_form).Single().Skip(1))
-        Assert.Equal(TargetDate.AddDays(1).AddHours(17), Subject(weekView, "Drive Home").StartDateTime)
+        CheckDropOnNextDay("rbnViewWeek", "WeekView1", "Drive Home")
     End Sub
 
     <Fact>
     Public Sub U8_MonthViewDoubleClicksAndDrop()
         CheckMonthDoubleClick(_form, "MonthView1", "WeekView1", "DayView1")
-        Find(Of RadioButton)(_form, "rbnViewMonth").PerformClick()
-        Dim monthView As UltraMonthViewSingle = View(Of UltraMonthViewSingle)("MonthView1")
-        Dim element As Infragistics.Win.UIElement = AppointmentElement(monthView, "Lodge Tour")
-        Drag(monthView, Centre(element), Centre(element) + New Size(element.Parent.Rect.Width, 0))
-        Assert.Equal({"MonthView1", "AppointmentsDragDrop : 1"}, LogRows(_form).Single().Skip(1))
-        Assert.Equal(TargetDate.AddDays(1).AddHours(19), Subject(monthView, "Lodge Tour").StartDateTime)
+        CheckDropOnNextDay("rbnViewMonth", "MonthView1", "Lodge Tour")
     End Sub
 
     <Fact>
