@@ -5,13 +5,7 @@ Imports AppointmentResizingIssue
 ''' The jobs of 002_AppointmentResizingIssue's Form1.
 ''' </summary>
 Public Class AppointmentResizingIssueTests
-    Implements IDisposable
-
-    Private ReadOnly _form As Form1 = Open(Of Form1)()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _form.Dispose()
-    End Sub
+    Inherits FormTests(Of Form1)
 
     <Fact>
     Public Sub R1_StartShowsTheOwnersAppointmentsInTheDayViewAt8am()

@@ -6,6 +6,20 @@ Imports Infragistics.Win.UltraWinSchedule
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
+''' Opens the form as the program starts it for each test, and closes it after.
+''' </summary>
+Public MustInherit Class FormTests(Of T As {Form, New})
+    Implements IDisposable
+
+    Protected ReadOnly _form As T = Open(Of T)()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _form.Dispose()
+    End Sub
+
+End Class
+
+''' <summary>
 ''' Opens the programs' forms as they start, finds their controls by designer name, drives the
 ''' views through their mouse handling, and the checks that both programs' jobs share.
 ''' </summary>

@@ -5,13 +5,7 @@ Imports UltraCalendarTesting
 ''' The jobs of 001_UltraCalendarTesting's frmMain and Module1.
 ''' </summary>
 Public Class UltraCalendarTestingTests
-    Implements IDisposable
-
-    Private ReadOnly _form As frmMain = Open(Of frmMain)()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _form.Dispose()
-    End Sub
+    Inherits FormTests(Of frmMain)
 
     Private Function View(Of T As Control)(name As String) As T
         Return Find(Of T)(_form, name)
