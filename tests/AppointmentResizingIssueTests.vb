@@ -11,6 +11,7 @@ Public Class AppointmentResizingIssueTests
     Public Sub R1_StartShowsTheOwnersAppointmentsInTheDayViewAt8am()
         Assert.Equal("Form1", _form.Text)
         CheckStart(_form, "UltraDayView1")
+        CheckStartInArabic(Of Form1)("UltraDayView1")
     End Sub
 
     <Fact>

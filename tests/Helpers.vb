@@ -34,6 +34,30 @@ Module Helpers
         Return form
     End Function
 
+    ''' <summary>
+    ''' Runs the action with the thread's culture set to the named one, then puts it back.
+    ''' </summary>
+    Sub InCulture(name As String, action As Action)
+        Dim current As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(name)
+        Try
+            action()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = current
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' As CheckStart, for a form opened under Arabic (Saudi Arabia), whose months are not English.
+    ''' </summary>
+    Sub CheckStartInArabic(Of T As {Form, New})(dayViewName As String)
+        InCulture("ar-SA", Sub()
+                               Using form As T = Open(Of T)()
+                                   CheckStart(form, dayViewName)
+                               End Using
+                           End Sub)
+    End Sub
+
     Function Find(Of T As Control)(form As Form, name As String) As T
         Return DirectCast(form.Controls.Find(name, True).Single(), T)
     End Function

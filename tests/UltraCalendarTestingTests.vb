@@ -29,6 +29,7 @@ Public Class UltraCalendarTestingTests
         Assert.Equal("Ultra Calendar Testing", _form.Text)
         CheckStart(_form, "DayView1")
         Assert.Empty(LogRows(_form))
+        CheckStartInArabic(Of frmMain)("DayView1")
     End Sub
 
     <Fact>
@@ -103,6 +104,7 @@ Public Class UltraCalendarTestingTests
     <Fact>
     Public Sub U12_AtTimeGivesThatDayAtTheTime()
         Assert.Equal(TargetDate.AddHours(10), AtTime(TargetDate.AddHours(15.5), "10am"))
+        InCulture("ja-JP", Sub() Assert.Equal(TargetDate.AddHours(17), AtTime(TargetDate, "5 pm")))
     End Sub
 
     <Fact>

@@ -21,10 +21,11 @@ Public Module Module1
         Try
             If String.IsNullOrEmpty(targetTime) Then Throw New ArgumentNullException("A valid target time must be provided")
             ' Only the day is kept from the input and its original time of day is dropped, so
-            ' "10am" yields that same day at 10:00:00.
-            dt = String.Format("{0} {1}", [date].ToString("dd MMMM yyyy"), targetTime)
-            If (IsDate(dt)) Then
-                dateResult = CDate(dt)
+            ' "10am" yields that same day at 10:00:00. The text is written and read in the invariant
+            ' culture, so English month names and am/pm parse under any culture.
+            dt = String.Format("{0} {1}", [date].ToString("dd MMMM yyyy", CultureInfo.InvariantCulture), targetTime)
+            If (Date.TryParse(dt, CultureInfo.InvariantCulture, DateTimeStyles.None, Nothing)) Then
+                dateResult = Date.Parse(dt, CultureInfo.InvariantCulture)
             Else
                 Throw New Exception(String.Format("The date and time provided do not evaluate to a valid date ( {0} )", dt))
             End If

@@ -38,7 +38,7 @@ Public Class frmMain
     ''' Every sample appointment, the activated day and the initial Day View scroll position are
     ''' placed relative to this date.
     ''' </summary>
-    Private _TargetDate As Date = CDate("21 Dec 2012")
+    Private _TargetDate As Date = New Date(2012, 12, 21)
 
 
     ''' <summary>

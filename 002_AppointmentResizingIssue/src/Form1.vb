@@ -12,7 +12,7 @@ Public Class Form1
     ''' <summary>
     ''' All appointments and the activated day are built from this date.
     ''' </summary>
-    Private _TargetDate As Date = "21 Dec 2012"
+    Private _TargetDate As Date = New Date(2012, 12, 21)
 
     ''' <summary>
     ''' The member names are the owner keys (via ToString), so renaming one changes the key used in
