@@ -187,13 +187,13 @@ Public Class frmMain
             If TypeOf (AppointmentUIElement.SelectableItem) Is Infragistics.Win.UltraWinSchedule.Appointment Then
 
                 ' It is an Appointment.
-                Dim DayView As Infragistics.Win.UltraWinSchedule.Appointment = CType(AppointmentUIElement.SelectableItem, Infragistics.Win.UltraWinSchedule.Appointment)
+                Dim Appointment As Infragistics.Win.UltraWinSchedule.Appointment = CType(AppointmentUIElement.SelectableItem, Infragistics.Win.UltraWinSchedule.Appointment)
 
                 ' Display the Appointment properties.
-                PropertyGrid1.SelectedObject = DayView
+                PropertyGrid1.SelectedObject = Appointment
                 ' The runtime type name is shown, so a subclass of Appointment appears under its
                 ' own name.
-                txtType.Text = DayView.GetType().Name
+                txtType.Text = Appointment.GetType().Name
 
             End If
 
