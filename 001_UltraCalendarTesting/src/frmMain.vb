@@ -271,9 +271,6 @@ Public Class frmMain
                 ' With no date range selected, the view does not change.
                 If UltraCalendarInfo1.SelectedDateRanges.Count > 0 Then
 
-                    ' Get the first date range.
-                    Dim Range As DateRange = UltraCalendarInfo1.SelectedDateRanges(0)
-
                     ' Checking the button raises CheckedChanged, which swaps the visible view.
                     rbnViewDay.Checked = True
 
@@ -335,9 +332,6 @@ Public Class frmMain
 
                 If UltraCalendarInfo1.SelectedDateRanges.Count > 0 Then
 
-                    ' Get the first date range.
-                    Dim Range As DateRange = UltraCalendarInfo1.SelectedDateRanges(0)
-
                     ' Checking the button raises CheckedChanged, which swaps the visible view.
                     rbnViewDay.Checked = True
 
@@ -360,13 +354,7 @@ Public Class frmMain
                     ' This is a Week Number.
                     Dim ElementWeek As Infragistics.Win.UltraWinSchedule.MonthViewSingle.WeekNumberUIElement = CType(ele, Infragistics.Win.UltraWinSchedule.MonthViewSingle.WeekNumberUIElement)
 
-                    ' The selected item.
-                    Dim Subject As Object = ElementWeek.SelectableItem
-
                     If ElementWeek.SelectableItem IsNot Nothing AndAlso TypeOf ElementWeek.SelectableItem Is Infragistics.Win.UltraWinSchedule.Week Then
-
-                        ' This is a Week.
-                        Dim Week As Infragistics.Win.UltraWinSchedule.Week = CType(ElementWeek.SelectableItem, Infragistics.Win.UltraWinSchedule.Week)
 
                         ' Checking the button raises CheckedChanged, which shows the Week View.
                         rbnViewWeek.Checked = True

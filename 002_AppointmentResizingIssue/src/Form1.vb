@@ -153,7 +153,6 @@ Public Class Form1
             ' the view stays as it is.
             If TypeOf element Is Infragistics.Win.UltraWinSchedule.WeekView.WeekAreaUIElement Then
                 If UltraCalendarInfo1.SelectedDateRanges.Count > 0 Then
-                    Dim dateRange As Infragistics.Win.UltraWinSchedule.DateRange = UltraCalendarInfo1.SelectedDateRanges(0)
                     rbnViewDay.Checked = True
                 End If
             End If
@@ -184,7 +183,6 @@ Public Class Form1
             Dim appt As Appointment = UltraMonthViewSingle1.GetAppointmentFromPoint(e.Location)
             If appt Is Nothing Then
                 If UltraCalendarInfo1.SelectedDateRanges.Count > 0 Then
-                    Dim dateRange As Infragistics.Win.UltraWinSchedule.DateRange = UltraCalendarInfo1.SelectedDateRanges(0)
                     rbnViewDay.Checked = True
                 End If
             End If
@@ -197,9 +195,7 @@ Public Class Form1
                     ' other type here throws InvalidCastException.
                     Dim weekNumberUIElement As Infragistics.Win.UltraWinSchedule.MonthViewSingle.WeekNumberUIElement = DirectCast(weekNumberElem, Infragistics.Win.UltraWinSchedule.MonthViewSingle.WeekNumberUIElement)
 
-                    Dim x = weekNumberUIElement.SelectableItem
                     If Not weekNumberUIElement.SelectableItem Is Nothing AndAlso TypeOf weekNumberUIElement.SelectableItem Is Infragistics.Win.UltraWinSchedule.Week Then
-                        Dim locWeek As Infragistics.Win.UltraWinSchedule.Week = DirectCast(weekNumberUIElement.SelectableItem, Infragistics.Win.UltraWinSchedule.Week)
                         rbnViewWeek.Checked = True
                     End If
 
